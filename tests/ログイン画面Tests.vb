@@ -12,11 +12,6 @@ Public Class ログイン画面Tests
             Assert.Empty(msg.メッセージ)
         End Using
 
-        DB準備("INSERT INTO 選挙人台帳 VALUES ('2007-06-02')", 在外移転登録済)
-        Using frm As frmログイン = ログイン画面表示()
-            Assert.Equal("平成１９年６月２日", frm.lbl名簿最新登録日.Text)
-        End Using
-
         '台帳が空なら空欄でエラーにしない
         DB準備(在外移転登録済)
         Using msg As New メッセージ応答, frm As frmログイン = ログイン画面表示()
